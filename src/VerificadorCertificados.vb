@@ -71,7 +71,7 @@ Public Class VerificadorCertificados
                 '--------------------------------------
                 ' Validar
 
-                X509_forVerify.Import(certificado.GetEncoded())
+                X509_forVerify = New System.Security.Cryptography.X509Certificates.X509Certificate2(certificado.GetEncoded())
 
                 chain.ChainPolicy.RevocationMode = X509RevocationMode.Offline
                 Dim validez As Boolean
@@ -104,8 +104,7 @@ Public Class VerificadorCertificados
                             Dim construir As Boolean = False
                             Dim partia As Boolean = False
                             For indice_Lista_aux As Integer = 0 To Lista_aux.Count - 1
-                                Dim x509 As System.Security.Cryptography.X509Certificates.X509Certificate2 = New System.Security.Cryptography.X509Certificates.X509Certificate2
-                                x509.Import(Lista_aux.Item(indice_Lista_aux).GetEncoded)
+                                Dim x509 As System.Security.Cryptography.X509Certificates.X509Certificate2 = New System.Security.Cryptography.X509Certificates.X509Certificate2(CType(Lista_aux.Item(indice_Lista_aux).GetEncoded, Byte()))
                                 Dim cad2 As X509Chain = New X509Chain
                                 cad2.ChainPolicy.RevocationFlag = X509RevocationFlag.EntireChain
                                 Dim resps As Boolean

@@ -1,0 +1,18 @@
+''' <summary>
+''' About box: the program's title, product name, version, copyright and description.
+''' </summary>
+Public NotInheritable Class AboutBox
+
+    Private Sub AboutBox_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Me.Text = "Acerca de " & My.Application.Info.Title
+        LabelProductName.Text = My.Application.Info.ProductName
+        LabelVersion.Text = "Versión " & My.Application.Info.Version.ToString
+        LabelCopyright.Text = My.Application.Info.Copyright
+        TextBoxDescription.Text = My.Application.Info.Description
+    End Sub
+
+    Private Sub OKButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OKButton.Click
+        Me.Close()
+    End Sub
+
+End Class
