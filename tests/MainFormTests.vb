@@ -140,6 +140,7 @@ Public Class MainFormTests
                                  End Sub)
                        f.AcercaDeMelteDexFreeToolStripMenuItem.PerformClick()
                        Assert.StartsWith("Acerca de MelteDex|MelteDex|Versión ", textos)
+                       Assert.EndsWith("|Comprueba firmas PKCS#7 y compara el resumen que contienen con el de un archivo.|&Aceptar", textos)
 
                        Dim avisos As New List(Of String)
                        Responder(Aceptar(avisos))

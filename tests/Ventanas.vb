@@ -15,14 +15,6 @@ Module Ventanas
         ' The program's settings go to this folder, not to the user's.
         Directory.CreateDirectory(Carpeta)
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", Carpeta)
-        Dim hilo As New Thread(Sub()
-                                   For Each trabajo As Action In trabajos.GetConsumingEnumerable()
-                                       trabajo()
-                                   Next
-                               End Sub)
-        hilo.IsBackground = True
-        hilo.SetApartmentState(ApartmentState.STA)
-        hilo.Start()
     End Sub
 
     Function Dato(ByVal nombre As String) As String
@@ -39,19 +31,32 @@ Module Ventanas
     ' One thread runs every test's windows: under Mono the form thread's context posts to the thread
     ' that first created it.
     Private ReadOnly trabajos As New Concurrent.BlockingCollection(Of Action)
+    Private hilo As Thread
 
     Sub ConVentana(ByVal prueba As Action(Of MainForm))
         Dim fallo As Exception = Nothing
         Dim hecho As New ManualResetEventSlim
+        If hilo Is Nothing Then
+            hilo = New Thread(Sub()
+                                  For Each trabajo As Action In trabajos.GetConsumingEnumerable()
+                                      trabajo()
+                                  Next
+                              End Sub)
+            hilo.IsBackground = True
+            hilo.SetApartmentState(ApartmentState.STA)
+            hilo.Start()
+        End If
         trabajos.Add(Sub()
-                         Dim f As New MainForm()
+                         Dim f As MainForm = Nothing
                          Try
+                             f = New MainForm()
                              f.Show()
                              prueba(f)
                          Catch ex As Exception
                              fallo = ex
                          Finally
-                             f.Dispose() ' Dispose, unlike Close, does not reach CerrarAplicacion
+                             If f IsNot Nothing Then f.Dispose() ' Dispose, unlike Close, does not reach CerrarAplicacion
+                             Application.DoEvents() ' the window leaves the screen
                              hecho.Set()
                          End Try
                      End Sub)
@@ -62,7 +67,7 @@ Module Ventanas
     Sub Esperar(ByVal condicion As Func(Of Boolean))
         Dim limite As Date = Date.Now.AddSeconds(20)
         While Not condicion()
-            Assert.True(Date.Now < limite, "tiempo agotado: " & String.Join(" / ", Application.OpenForms.Cast(Of Form)().Select(Function(v) v.Text & v.Modal.ToString & v.Visible.ToString)))
+            Assert.True(Date.Now < limite, "tiempo agotado")
             Application.DoEvents()
             Thread.Sleep(20)
         End While
