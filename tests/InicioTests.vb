@@ -28,7 +28,7 @@ Public Class InicioTests
 
     ' Starts the program, runs pasos, waits for the main window and leaves through Archivo > Salir.
     Private Sub Sesion(ByVal pasos As Action)
-        Dim inicio As New ProcessStartInfo("mono", """" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "MelteDex.exe") & """") With {.UseShellExecute = False}
+        Dim inicio As New ProcessStartInfo("mono", """" & Path.Combine(Salida, "MelteDex.exe") & """") With {.UseShellExecute = False}
         inicio.EnvironmentVariables("XDG_DATA_HOME") = ajustes
         Using programa As Process = Process.Start(inicio)
             Try

@@ -10,6 +10,7 @@ Imports System.Threading
 ''' </summary>
 Module Ventanas
     Public ReadOnly Carpeta As String = Path.Combine(Path.GetTempPath(), "MelteDex.Tests")
+    Public ReadOnly Salida As String = AppDomain.CurrentDomain.BaseDirectory
 
     Sub New()
         ' The program's settings go to this folder, not to the user's.
@@ -18,7 +19,7 @@ Module Ventanas
     End Sub
 
     Function Dato(ByVal nombre As String) As String
-        Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", nombre)
+        Return Path.Combine(Salida, "data", nombre)
     End Function
 
     Function Temporal(ByVal nombre As String, Optional ByVal texto As String = Nothing) As String
@@ -36,16 +37,22 @@ Module Ventanas
     Sub ConVentana(ByVal prueba As Action(Of MainForm))
         Dim fallo As Exception = Nothing
         Dim hecho As New ManualResetEventSlim
-        If hilo Is Nothing Then
-            hilo = New Thread(Sub()
-                                  For Each trabajo As Action In trabajos.GetConsumingEnumerable()
-                                      trabajo()
-                                  Next
-                              End Sub)
-            hilo.IsBackground = True
-            hilo.SetApartmentState(ApartmentState.STA)
-            hilo.Start()
-        End If
+        While hilo Is Nothing
+            Dim listo As New ManualResetEventSlim
+            Dim nuevo As New Thread(Sub()
+                                        listo.Set()
+                                        For Each trabajo As Action In trabajos.GetConsumingEnumerable()
+                                            trabajo()
+                                        Next
+                                    End Sub)
+            nuevo.IsBackground = True
+            nuevo.SetApartmentState(ApartmentState.STA)
+            Using ExecutionContext.SuppressFlow()
+                nuevo.Start()
+            End Using
+            ' Under Mono a thread started after child processes now and then never runs: then another.
+            If listo.Wait(5000) Then hilo = nuevo
+        End While
         trabajos.Add(Sub()
                          Dim f As MainForm = Nothing
                          Try
