@@ -37,7 +37,8 @@ Module Ventanas
     Sub ConVentana(ByVal prueba As Action(Of MainForm))
         Dim fallo As Exception = Nothing
         Dim hecho As New ManualResetEventSlim
-        While hilo Is Nothing
+        For intento As Integer = 1 To 3
+            If hilo IsNot Nothing Then Exit For
             Dim listo As New ManualResetEventSlim
             Dim nuevo As New Thread(Sub()
                                         listo.Set()
@@ -50,9 +51,10 @@ Module Ventanas
             Using ExecutionContext.SuppressFlow()
                 nuevo.Start()
             End Using
-            ' Under Mono a thread started after child processes now and then never runs: then another.
+            ' Under Mono a new thread now and then never runs: then another is started.
             If listo.Wait(5000) Then hilo = nuevo
-        End While
+        Next
+        Assert.True(hilo IsNot Nothing, "el hilo de las ventanas no arranca")
         trabajos.Add(Sub()
                          Dim f As MainForm = Nothing
                          Try
