@@ -1,5 +1,6 @@
 ''' <summary>
-''' About box: the program's title, product name, version, copyright and description.
+''' About box: the program's title, product name, version, copyright and description. Its button,
+''' whose DialogResult is Cancel, closes it.
 ''' </summary>
 Public NotInheritable Class AboutBox
 
@@ -9,10 +10,6 @@ Public NotInheritable Class AboutBox
         LabelVersion.Text = "Versión " & My.Application.Info.Version.ToString
         LabelCopyright.Text = My.Application.Info.Copyright
         TextBoxDescription.Text = My.Application.Info.Description
-    End Sub
-
-    Private Sub OKButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OKButton.Click
-        Me.Close()
     End Sub
 
 End Class
