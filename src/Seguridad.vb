@@ -14,7 +14,7 @@ Imports Org.BouncyCastle.Security
 Public Class Seguridad
     ''' <summary>
     ''' Reads datos as a CMS SignedData and has verificador check its signer. False, after a message,
-    ''' when datos holds no SignedData with a signer.
+    ''' when datos holds no SignedData with a signer, or lacks a signer's certificate.
     ''' </summary>
     Public Function procedimientoVerificacion(ByVal datos As Byte(), ByVal verificador As VerificadorCertificados, ByRef encabezado As SignerInformation, ByRef certificado As Org.BouncyCastle.X509.X509Certificate, ByRef colorAviso As MainForm.colorpropio, ByRef respuesta As String) As Boolean
         Dim firma As CmsSignedData
@@ -25,7 +25,7 @@ Public Class Seguridad
             Return Mensaje()
         End Try
         verificador.VerificarCertificados(firma.GetCertificates("Collection"), firma.GetSignerInfos(), encabezado, certificado, colorAviso, respuesta)
-        Return True
+        Return certificado IsNot Nothing
     End Function
 
     Private Function Mensaje() As Boolean

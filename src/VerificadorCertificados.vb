@@ -19,12 +19,20 @@ Public Class VerificadorCertificados
             chain.ChainPolicy.RevocationMode = X509RevocationMode.NoCheck
             chain.ChainPolicy.VerificationFlags = X509VerificationFlags.IgnoreNotTimeValid Or X509VerificationFlags.IgnoreCtlNotTimeValid Or X509VerificationFlags.IgnoreNotTimeNested
 
+            ' The report holds every signer, and the grade is the worst of theirs.
+            cadena = "{\rtf1\ansi "
+            gradoBondad = MainForm.colorpropio.Valido
             For Each Siginfo In infoFirmas.GetSigners()
+                Dim gradoAnterior As MainForm.colorpropio = gradoBondad
                 Dim lista As System.Collections.ArrayList = grupoCertificados.GetMatches(Siginfo.SignerID)
                 If lista.Count > 1 Then
                     certificado = lista(0)
                 ElseIf lista.Count = 1 Then
                     certificado = lista(0)
+                Else
+                    MsgBox("El archivo indicado no contiene el certificado del firmante", MsgBoxStyle.Exclamation, "Error de formato")
+                    certificado = Nothing
+                    Exit Sub
                 End If
                 Dim Lista_certificados As System.Collections.ArrayList = grupoCertificados.GetMatches(Nothing)
                 Dim Lista_aux As New System.Collections.ArrayList
@@ -39,25 +47,23 @@ Public Class VerificadorCertificados
 
                 Next
 
-                cadena = "{\rtf1\ansi "
-
                 Try
-                    cadena = cadena & ("{\b Firmado por: }" & certificado.SubjectDN.GetValues(X509Name.CN)(0) & "\par" & System.Environment.NewLine)
+                    cadena = cadena & ("{\b Firmado por: }" & TextoRtf(certificado.SubjectDN.GetValues(X509Name.CN)(0)) & "\par" & System.Environment.NewLine)
 
                 Catch ex As Exception
 
                     Try
-                        cadena = cadena & ("{\b Firmado por: }" & certificado.SubjectDN.GetValues()(0) & "\par" & System.Environment.NewLine)
+                        cadena = cadena & ("{\b Firmado por: }" & TextoRtf(certificado.SubjectDN.GetValues()(0)) & "\par" & System.Environment.NewLine)
                     Catch ex2 As Exception
 
                     End Try
 
                 End Try
                 Try
-                    cadena = cadena & ("{\b Avalado por: }" & certificado.IssuerDN.GetValues(X509Name.CN)(0) & "\par" & System.Environment.NewLine)
+                    cadena = cadena & ("{\b Avalado por: }" & TextoRtf(certificado.IssuerDN.GetValues(X509Name.CN)(0)) & "\par" & System.Environment.NewLine)
                 Catch ex As Exception
                     Try
-                        cadena = cadena & ("{\b Avalado por: }" & certificado.IssuerDN.GetValues()(0) & "\par" & System.Environment.NewLine)
+                        cadena = cadena & ("{\b Avalado por: }" & TextoRtf(certificado.IssuerDN.GetValues()(0)) & "\par" & System.Environment.NewLine)
                     Catch ex2 As Exception
 
                     End Try
@@ -168,6 +174,8 @@ Public Class VerificadorCertificados
                         If chain.ChainStatus(n).Status.ToString.Equals("UntrustedRoot") Then gradoBondad = MainForm.colorpropio.Incierto
                     Next
                 End If
+                If gradoAnterior > gradoBondad Then gradoBondad = gradoAnterior
+                cadena = cadena & "\par" & System.Environment.NewLine
             Next
 
             Dim F As Boolean() = certificado.GetKeyUsage
@@ -187,5 +195,10 @@ Public Class VerificadorCertificados
             Principal.CerrarAplicacion()
         End Try
     End Sub
+
+    ' Escapes RTF's control characters, so a certificate's names show as they are written.
+    Private Shared Function TextoRtf(ByVal texto As String) As String
+        Return texto.Replace("\", "\\").Replace("{", "\{").Replace("}", "\}")
+    End Function
 #End Region
 End Class

@@ -38,8 +38,33 @@ Public Class MainFormTests
                            Assert.Equal({"El archivo indicado no contiene una firma PKCS7 válida"}, avisos)
                            Assert.False(f.SaveCertButton.Enabled OrElse f.CompareButton.Enabled, ruta)
                        Next
+                       ' A signature made without its signer's certificate is not checked.
+                       Dim sinCertificado As New List(Of String)
+                       Cargar(f, Dato("sincert.p7s"), sinCertificado)
+                       Assert.Equal({"El archivo indicado no contiene el certificado del firmante"}, sinCertificado)
+                       Assert.False(f.SaveCertButton.Enabled OrElse f.CompareButton.Enabled)
                        Cargar(f, Dato("doc.p7s"))
                        Assert.Equal(resumenDoc, f.HashBox.Text)
+                   End Sub)
+    End Sub
+
+    <Fact>
+    Sub CargarFirma_VariosFirmantes()
+        ConVentana(Sub(f)
+                       ' Trusts the last signer, whose certificate the program saves.
+                       Cargar(f, Dato("dos.p7s"))
+                       Dim ruta As String = Temporal("sur.crt")
+                       Responder(Elegir(ruta))
+                       f.SaveCertButton.PerformClick()
+                       Using raices As New X509Store(StoreName.Root, StoreLocation.CurrentUser)
+                           raices.Open(OpenFlags.ReadWrite)
+                           raices.Add(New X509Certificate2(ruta))
+                       End Using
+                       ' The report names every signer, and the untrusted first one sets the colour.
+                       Cargar(f, Dato("dos.p7s"))
+                       Assert.Contains("Firmado por: Otro firmante", f.MainBox.Text)
+                       Assert.Contains("Firmado por: Firmante {Sur}", f.MainBox.Text)
+                       Assert.Equal(Color.Yellow, f.MainBox.BackColor)
                    End Sub)
     End Sub
 

@@ -13,9 +13,10 @@ Module Ventanas
     Public ReadOnly Salida As String = AppDomain.CurrentDomain.BaseDirectory
 
     Sub New()
-        ' The program's settings go to this folder, not to the user's.
+        ' The program's settings and Mono's certificate stores go to this folder, not to the user's.
         Directory.CreateDirectory(Carpeta)
         Environment.SetEnvironmentVariable("XDG_DATA_HOME", Carpeta)
+        Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Carpeta)
     End Sub
 
     Function Dato(ByVal nombre As String) As String
