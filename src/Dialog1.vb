@@ -36,6 +36,7 @@ Public Class Dialog1
                 Me.Close()
             Catch ex As Exception
                 MsgBox("Ha ocurrido un error imprevisto. Cerrando la aplicacion", MsgBoxStyle.Exclamation, "Error imprevisto")
+                Principal.CerrarAplicacion()
             End Try
 
         Else 'Si no esta tildado el chackBox
@@ -63,6 +64,7 @@ Public Class Dialog1
                         Me.Close()
                     Catch ex As Exception
                         MsgBox("Ha ocurrido un error imprevisto. Cerrando la aplicacion", MsgBoxStyle.Exclamation, "Error imprevisto")
+                        Principal.CerrarAplicacion()
                     End Try
             End Select
 
@@ -85,6 +87,7 @@ Public Class Dialog1
             Me.Close()
         Catch ex As Exception
             MsgBox("Ha ocurrido un error imprevisto. Cerrando la aplicacion", MsgBoxStyle.Exclamation, "Error imprevisto")
+            Principal.CerrarAplicacion()
         End Try
     End Sub
 

@@ -172,27 +172,28 @@ Public Class MainForm
                 Dim cerrado As Boolean = False 'a false
                 ' The PEM text is read again from rutaFirma because the stream was closed above.
                 ' rutaFirma must still name the file chosen in LoadCertButton_Click.
-                Dim objStr As New StreamReader(rutaFirma)
+                Using objStr As New StreamReader(rutaFirma)
 
-                Do
-                    Dim linePEM As String = objStr.ReadLine
-                    If linePEM Is Nothing Then cerrado = True
-                    ' At end of file linePEM is Nothing, so IsMatch throws and the Catch below
-                    ' clears bFormatoPEM; a file without a BEGIN/END pair therefore ends up as the
-                    ' raw bytes. Only the label PKCS7 with at least three dashes on each side is
-                    ' recognised.
-                    If System.Text.RegularExpressions.Regex.IsMatch(linePEM, "^[\s]*[-]{3,}BEGIN PKCS7[-]{3,}[\s]*$") Then
-                        bFormatoPEM = True
-                        ' A later BEGIN line discards what was collected, so the block kept is the
-                        ' one just before the first END.
-                        encodedStream = New StringBuilder 'Reinicializamos la cadena
-                    ElseIf System.Text.RegularExpressions.Regex.IsMatch(linePEM, "^[\s]*[-]{3,}END PKCS7[-]{3,}[\s]*$") And (bFormatoPEM = True) Then
-                        cerrado = True : Exit Do 'Hemos terminado de almacenar la cadena
-                    ElseIf bFormatoPEM = True Then
-                        encodedStream.Append(linePEM) : encodedStream.AppendLine() 'Añadimos los datos
-                    End If
-                    If cerrado = True Then Exit Do
-                Loop
+                    Do
+                        Dim linePEM As String = objStr.ReadLine
+                        If linePEM Is Nothing Then cerrado = True
+                        ' At end of file linePEM is Nothing, so IsMatch throws and the Catch below
+                        ' clears bFormatoPEM; a file without a BEGIN/END pair therefore ends up as the
+                        ' raw bytes. Only the label PKCS7 with at least three dashes on each side is
+                        ' recognised.
+                        If System.Text.RegularExpressions.Regex.IsMatch(linePEM, "^[\s]*[-]{3,}BEGIN PKCS7[-]{3,}[\s]*$") Then
+                            bFormatoPEM = True
+                            ' A later BEGIN line discards what was collected, so the block kept is the
+                            ' one just before the first END.
+                            encodedStream = New StringBuilder 'Reinicializamos la cadena
+                        ElseIf System.Text.RegularExpressions.Regex.IsMatch(linePEM, "^[\s]*[-]{3,}END PKCS7[-]{3,}[\s]*$") And (bFormatoPEM = True) Then
+                            cerrado = True : Exit Do 'Hemos terminado de almacenar la cadena
+                        ElseIf bFormatoPEM = True Then
+                            encodedStream.Append(linePEM) : encodedStream.AppendLine() 'Añadimos los datos
+                        End If
+                        If cerrado = True Then Exit Do
+                    Loop
+                End Using
                 If (bFormatoPEM = True) Then
                     Dim dato As String = encodedStream.ToString
                     datosPEM = Convert.FromBase64String(dato) : End If
