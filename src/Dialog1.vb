@@ -1,15 +1,15 @@
 Public Class Dialog1
 
-    Dim setin As New My.MySettings
-    Dim i As Short = 0 'Lleva el paso de la explicacion que se muestra
+    Dim configuracion As New My.MySettings
+    Dim paso As Short = 0 'Lleva el paso de la explicacion que se muestra
 
     Dim path As System.Uri
 
     Private Sub Dialog1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         MainForm.directorioAyuda.Text = Application.StartupPath
 
-        ' saludo is shown now; i names the next page, so i=1 loads saludo2.
-        i = 1 'El proximo paso. Ahora paso el 1
+        ' saludo is shown now; paso names the next page, so paso=1 loads saludo2.
+        paso = 1 'El proximo paso. Ahora paso el 1
 
         Dim sa As String = My.Resources.saludo ' Explicacion a mostrar
 
@@ -24,8 +24,8 @@ Public Class Dialog1
         If CheckBox.Checked Then 'Si esta tildado
 
             ' Saved before the main window opens.
-            setin.VerExplicacion = False
-            setin.Save()
+            configuracion.VerExplicacion = False
+            configuracion.Save()
 
             Me.DialogResult = System.Windows.Forms.DialogResult.OK
             Me.Visible = False
@@ -43,7 +43,7 @@ Public Class Dialog1
 
             Dim str As String = Nothing
 
-            Select Case i 'Dependiendo del paso del tutorial se muestra una explicacion diferente
+            Select Case paso 'Dependiendo del paso del tutorial se muestra una explicacion diferente
                 Case 1
                     str = My.Resources.saludo2
                 Case 2
@@ -56,9 +56,9 @@ Public Class Dialog1
 
                 Case 5
                     Me.Visible = False
-                    ' Reset to 0 so the increment below leaves i at 1, and a further click would
+                    ' Reset to 0 so the increment below leaves paso at 1, and a further click would
                     ' start the tour again from saludo2.
-                    i = 0
+                    paso = 0
                     Try
                         MainForm.ShowDialog()
                         Me.Close()
@@ -70,9 +70,9 @@ Public Class Dialog1
 
             WebBrowser1.DocumentText = str
 
-            ' After case 4 this makes i 5, so the next click opens the main window instead of
+            ' After case 4 this makes paso 5, so the next click opens the main window instead of
             ' another page.
-            i = i + 1
+            paso = paso + 1
         End If
 
     End Sub

@@ -34,7 +34,7 @@ Partial Class MainForm
         Me.Label3 = New System.Windows.Forms.Label
         Me.CompareButton = New System.Windows.Forms.Button
         Me.ArchivoToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.SdToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.VolverMostrarBienvenidaToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.SalirToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.AyudaToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.AyudaToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem
@@ -193,17 +193,17 @@ Partial Class MainForm
         '
         'ArchivoToolStripMenuItem
         '
-        Me.ArchivoToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.SdToolStripMenuItem, Me.SalirToolStripMenuItem})
+        Me.ArchivoToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.VolverMostrarBienvenidaToolStripMenuItem, Me.SalirToolStripMenuItem})
         Me.ArchivoToolStripMenuItem.Name = "ArchivoToolStripMenuItem"
         Me.ArchivoToolStripMenuItem.Size = New System.Drawing.Size(55, 20)
         Me.ArchivoToolStripMenuItem.Text = "&Archivo"
         '
-        'SdToolStripMenuItem
+        'VolverMostrarBienvenidaToolStripMenuItem
         '
-        Me.SdToolStripMenuItem.Image = My.Resources.Resources.volver
-        Me.SdToolStripMenuItem.Name = "SdToolStripMenuItem"
-        Me.SdToolStripMenuItem.Size = New System.Drawing.Size(209, 22)
-        Me.SdToolStripMenuItem.Text = "Volver a mostrar Bienvenida"
+        Me.VolverMostrarBienvenidaToolStripMenuItem.Image = My.Resources.Resources.volver
+        Me.VolverMostrarBienvenidaToolStripMenuItem.Name = "VolverMostrarBienvenidaToolStripMenuItem"
+        Me.VolverMostrarBienvenidaToolStripMenuItem.Size = New System.Drawing.Size(209, 22)
+        Me.VolverMostrarBienvenidaToolStripMenuItem.Text = "Volver a mostrar Bienvenida"
         '
         'SalirToolStripMenuItem
         '
@@ -352,7 +352,7 @@ Partial Class MainForm
     Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents AcercaDeMelteDexFreeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
-    Friend WithEvents SdToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents VolverMostrarBienvenidaToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents directorioAyuda As System.Windows.Forms.Label
     Friend WithEvents Label4 As System.Windows.Forms.Label
     Friend WithEvents Label5 As System.Windows.Forms.Label

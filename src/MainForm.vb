@@ -31,7 +31,7 @@ Public Class MainForm
     Dim stateTemp As Boolean
     Dim stateWait As Boolean
     'Para acceder a la configuraciones del usuario
-    Dim setin As My.MySettings = New My.MySettings
+    Dim configuracion As My.MySettings = New My.MySettings
     'Declaramos una variable privada para emplear los eventos del timer
     Private WithEvents tmrEspera As New System.Windows.Forms.Timer()
     'Declaramos una variable privada para decidir si mostrar o no la ventana de espera
@@ -90,8 +90,8 @@ Public Class MainForm
         rutaFirma = dlgAbrir.FileName
         ' leerPKCS7Data closes this stream once it has read it.
         Dim flujo As Stream = dlgAbrir.OpenFile
-        Dim llamadix As TratamientoBack = New TratamientoBack(datInit, datCallBack, flujo) 'Creamos el objeto para la ejecución en segundo plano
-        llamadix.Start()
+        Dim llamadaLectura As TratamientoBack = New TratamientoBack(datInit, datCallBack, flujo) 'Creamos el objeto para la ejecución en segundo plano
+        llamadaLectura.Start()
         Me.Refresh()
     End Sub
     Private Sub SaveCertButton_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SaveCertButton.Click
@@ -111,7 +111,7 @@ Public Class MainForm
     Private Function leerPKCS7Data(ByVal fileId As Object) As Object
         Dim datos As Byte() = Nothing
         Dim datosPEM As Byte() = Nothing
-        Dim dataName As String
+        Dim textoFirma As String
         Dim flujoArchivo As Stream = CType(fileId, Stream)
         ' The buffer covers the whole file, whose length must fit in an Integer. An empty file
         ' gives an empty array and skips the read loop.
@@ -145,7 +145,7 @@ Public Class MainForm
             Dim codificacion As ASCIIEncoding = New ASCIIEncoding()
             ' ASCII decoding turns the bytes into text for the Base64 and PEM tests; bytes above
             ' 127 become "?".
-            dataName = codificacion.GetString(PKCS7Data)
+            textoFirma = codificacion.GetString(PKCS7Data)
         Catch exc As Exception
             MsgBox("Problemas al intentar leer el archivo de firma indicado. Puede ser debido al gran tamaño", MsgBoxStyle.Information, "Error imprevisto")
             Me.UseWaitCursor = False
@@ -159,7 +159,7 @@ Public Class MainForm
             ' Convert.FromBase64String skips spaces and line breaks, so plain Base64 split over
             ' lines is accepted here. PEM armour lines contain dashes and fail here, which sends
             ' them to the PEM parser below.
-            datos = Convert.FromBase64String(dataName)
+            datos = Convert.FromBase64String(textoFirma)
             bFormatoB64 = True 'Es formato CRUDO y puede ser DER
         Catch exc As Exception
             bFormatoB64 = False
@@ -214,16 +214,16 @@ Public Class MainForm
     Private Sub manejoPKCS7Data(ByVal O As Object)
         '---- COMPROBAMOS EL PKCS7 EN CONJUNTO -----
         Dim colorAviso As colorpropio
-        Dim bandewrr As Boolean
+        Dim verificado As Boolean
         Dim Seg As Seguridad = New Seguridad()
         Dim encabezado As SignerInformation = Nothing
         Dim respuesta As String = Nothing
         Dim certificado As Org.BouncyCastle.X509.X509Certificate = Nothing
         'Entrega de resultados (en HILO PRINCIPAL aquí) -> Verificación general del sellado digital, en relación con el árbol de certificación
         Try
-            bandewrr = Seg.procedimientoVerificacion(O, instanciaVerificacion, encabezado, certificado, colorAviso, respuesta) 'encabezado y certificado no se inicia
+            verificado = Seg.procedimientoVerificacion(O, instanciaVerificacion, encabezado, certificado, colorAviso, respuesta) 'encabezado y certificado no se inicia
             'Mostramos resultados
-            If (bandewrr = True) Then
+            If (verificado = True) Then
                 MainBox.Clear()
                 'Manejo del color de la advertencia
                 Select Case colorAviso
@@ -280,8 +280,8 @@ Public Class MainForm
         Dim n As Long
 
         'Variables necesarias para la ventana de espera
-        Dim Lenght As Long = CLng(fileId.Length)
-        If Lenght = 0 Then Lenght = 1
+        Dim longitud As Long = CLng(fileId.Length)
+        If longitud = 0 Then longitud = 1
         Dim maximo As Long = 10000000
         Dim r As Long = 0
         Dim totalByte As Integer
@@ -300,7 +300,7 @@ Public Class MainForm
                 digest.BlockUpdate(fileData, 0, CInt(n)) 'Almacenamos los datos
             End If
             'Cálculo para la ventana de espera
-            totalByte = CInt(((r * 100) / Lenght))
+            totalByte = CInt(((r * 100) / longitud))
             ' Only a rise is reported, so at most 100 progress calls are made however large the
             ' file is.
             If (temp < totalByte) Then
@@ -388,31 +388,31 @@ Public Class MainForm
         tmrEspera.Enabled = True
         tmrEspera.Start()
     End Sub
-    Private Sub timer_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrEspera.Tick
+    Private Sub tmrEspera_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrEspera.Tick
         ' The timer is one-shot: it stops on its first tick.
         tmrEspera.Enabled = False
         activaBarra = True
     End Sub
 #End Region
 
-    Private Function ToHex(ByVal stin As Byte()) As String
-        Dim cell As StringBuilder = New StringBuilder(stin.Length * 2)
-        For i As Integer = 0 To stin.Length - 1
+    Private Function ToHex(ByVal datos As Byte()) As String
+        Dim cadenaHex As StringBuilder = New StringBuilder(datos.Length * 2)
+        For i As Integer = 0 To datos.Length - 1
             ' Each byte becomes two uppercase hex digits, high nibble first, so 10 gives "0A" and
             ' 255 gives "FF". showDigest compares these strings directly.
-            cell.Append(CStr((stin(i) \ 16).ToString("X")) + (stin(i) Mod 16).ToString("X"))
+            cadenaHex.Append(CStr((datos(i) \ 16).ToString("X")) + (datos(i) Mod 16).ToString("X"))
         Next i
-        Return cell.ToString()
+        Return cadenaHex.ToString()
     End Function
 
     Private Sub AcercaDeMelteDexFreeToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AcercaDeMelteDexFreeToolStripMenuItem.Click
         AboutBox.ShowDialog()
     End Sub
     'Cerrar el programa!
-    Private Sub Form1_Closing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+    Private Sub MainForm_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Principal.CerrarAplicacion()
     End Sub
-    Private Sub SalirToolStripMenuItem_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SalirToolStripMenuItem.Click
+    Private Sub SalirToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SalirToolStripMenuItem.Click
         Principal.CerrarAplicacion()
     End Sub
 
@@ -426,9 +426,9 @@ Public Class MainForm
         End Try
     End Sub
 
-    Private Sub SdToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SdToolStripMenuItem.Click
-        setin.VerExplicacion = True
-        setin.Save()
+    Private Sub VolverMostrarBienvenidaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles VolverMostrarBienvenidaToolStripMenuItem.Click
+        configuracion.VerExplicacion = True
+        configuracion.Save()
         MsgBox("La próxima vez que inicie la aplicación volverá a aparecer el diálogo de bienvenida", MsgBoxStyle.Information, "Información")
     End Sub
 

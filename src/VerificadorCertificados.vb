@@ -108,7 +108,7 @@ Public Class VerificadorCertificados
                         If chain.ChainStatus(indiceEstado).Status.ToString = "PartialChain" Then
 
                             Dim construir As Boolean = False
-                            Dim partia As Boolean = False
+                            Dim parcial As Boolean = False
                             For indice_Lista_aux As Integer = 0 To Lista_aux.Count - 1
                                 Dim x509 As System.Security.Cryptography.X509Certificates.X509Certificate2 = New System.Security.Cryptography.X509Certificates.X509Certificate2(CType(Lista_aux.Item(indice_Lista_aux).GetEncoded, Byte()))
                                 Dim cad2 As X509Chain = New X509Chain
@@ -122,11 +122,11 @@ Public Class VerificadorCertificados
                                 Else
                                     For o As Integer = 0 To cad2.ChainStatus.Length - 1
                                         If cad2.ChainStatus(o).Status.ToString().Equals("PartialChain") Then
-                                            partia = True
+                                            parcial = True
                                             Exit For
                                         End If
                                     Next
-                                    If Not partia Then
+                                    If Not parcial Then
                                         construir = True
                                         Exit For
                                     End If
@@ -178,10 +178,10 @@ Public Class VerificadorCertificados
                 cadena = cadena & "\par" & System.Environment.NewLine
             Next
 
-            Dim F As Boolean() = certificado.GetKeyUsage
+            Dim usos As Boolean() = certificado.GetKeyUsage
 
-            If Not F Is Nothing Then
-                If Not F(0) Then
+            If Not usos Is Nothing Then
+                If Not usos(0) Then
                     cadena = cadena & "{ Entre los propósitos del certificado firmante no se encuentra la firma de documentos}"
                     gradoBondad = MainForm.colorpropio.Incierto
                 End If

@@ -169,7 +169,7 @@ Public Class MainFormTests
 
                        Dim avisos As New List(Of String)
                        Responder(Aceptar(avisos))
-                       f.SdToolStripMenuItem.PerformClick()
+                       f.VolverMostrarBienvenidaToolStripMenuItem.PerformClick()
                        Assert.Single(avisos)
                    End Sub)
         Assert.True(New My.MySettings().VerExplicacion)
