@@ -3,8 +3,6 @@ Public Class Dialog1
     Dim configuracion As New My.MySettings
     Dim paso As Short = 0 'Lleva el paso de la explicacion que se muestra
 
-    Dim path As System.Uri
-
     Private Sub Dialog1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         MainForm.directorioAyuda.Text = Application.StartupPath
 

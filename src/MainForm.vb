@@ -8,7 +8,6 @@ Imports System.Text
 Imports System.Threading
 Imports System.Windows.Forms
 Imports System.Security.Cryptography
-Imports System.ApplicationException
 Imports Org.BouncyCastle.Cms
 Imports Org.BouncyCastle.Asn1
 
@@ -38,7 +37,6 @@ Public Class MainForm
     Private activaBarra As Boolean = False
     'Declaramos una variable privada que guarda el valor de progreso en el proceso en 2do plano
     Private valor As Long
-    Private valor1 As Long
     'Declaramos una variable privada que guarda el archivo que se desea comparar
     Private archComp As OpenFileDialog
     'Declaramos una variable privada que guarda la ruta del archivo que contiene la firma
@@ -59,7 +57,7 @@ Public Class MainForm
     ''' Result of comprobacionesExtra. Fallo stops the display, and only RSA yields a shown digest.
     ''' </summary>
     Public Enum resultado
-        RSA = 0  '0
+        RSA = 0
         DSA = 1 'No soporta desencriptado por BouncyCastle!
         Otros = 2
         Fallo = 3
@@ -228,7 +226,7 @@ Public Class MainForm
                 'Manejo del color de la advertencia
                 Select Case colorAviso
                     Case colorpropio.Valido
-                        MainBox.BackColor = Color.FromArgb(CType(CType(200, Byte), Integer), CType(CType(235, Byte), Integer), CType(CType(200, Byte), Integer))
+                        MainBox.BackColor = Color.FromArgb(200, 235, 200)
                     Case colorpropio.Problemas_Tiempo
                         MainBox.BackColor = Color.Orange
                     Case colorpropio.Incierto
@@ -276,20 +274,19 @@ Public Class MainForm
         'Instanciamos el digester (un array de bytes random donde se almacena la extracción y la operación de hashing que escogimos con el digestName -> string)
         Me.digest = cad.GetDigestInstance(digestName) ' el digestName se hereda del proceso de verificación original
         ' Sized to the chosen hash's output length; showDigest reads this field after DoFinal.
-        Me.output = CType(Array.CreateInstance(GetType(Byte), digest.GetDigestSize), Byte())
+        Me.output = New Byte(digest.GetDigestSize - 1) {}
         Dim n As Long
 
         'Variables necesarias para la ventana de espera
         Dim longitud As Long = CLng(fileId.Length)
         If longitud = 0 Then longitud = 1
-        Dim maximo As Long = 10000000
         Dim r As Long = 0
         Dim totalByte As Integer
         Dim temp As Integer = 0
 
         'Leemos el archivo con la longitud siguiente
         Dim numBytesToRead As Integer = 65536 '--> Byte[] => (64 K)
-        Dim fileData As Byte() = CType(Array.CreateInstance(GetType(Byte), numBytesToRead), Byte())
+        Dim fileData As Byte() = New Byte(numBytesToRead - 1) {}
 
         'Reinicializamos y manejamos el Digester
         digest.Reset()
@@ -400,7 +397,7 @@ Public Class MainForm
         For i As Integer = 0 To datos.Length - 1
             ' Each byte becomes two uppercase hex digits, high nibble first, so 10 gives "0A" and
             ' 255 gives "FF". showDigest compares these strings directly.
-            cadenaHex.Append(CStr((datos(i) \ 16).ToString("X")) + (datos(i) Mod 16).ToString("X"))
+            cadenaHex.Append((datos(i) \ 16).ToString("X") + (datos(i) Mod 16).ToString("X"))
         Next i
         Return cadenaHex.ToString()
     End Function

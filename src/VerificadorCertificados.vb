@@ -83,17 +83,10 @@ Public Class VerificadorCertificados
                 Dim validez As Boolean
                 validez = chain.Build(X509_forVerify)
 
-                Dim validez_texto As String = ""
                 Dim hayRevocacion As Boolean = False
                 Dim soloRevocacion As Boolean = True
 
                 For Each estado As X509ChainStatus In chain.ChainStatus
-                    Dim texto As String = (estado.Status).ToString()
-                    If Not texto.Equals("") Then
-                        validez_texto = (estado.Status).ToString()
-                    Else
-
-                    End If
                     Select Case estado.Status
                         Case X509ChainStatusFlags.RevocationStatusUnknown, X509ChainStatusFlags.OfflineRevocation
                             hayRevocacion = True
